@@ -177,6 +177,78 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    Public Sub connectP3D(ByVal hWnd As IntPtr)
+        ' Without a running simulator the constructor throws, and the status stays disconnected.
+        Try
+            P3D_simconnect = New SimConnect("XBirds", hWnd, WM_USER_SIMCONNECT, Nothing, 0)
+        Catch ex As COMException
+            Return
+        End Try
+
+        AddHandler P3D_simconnect.OnRecvOpen, AddressOf simconnect_OnRecvOpen
+        AddHandler P3D_simconnect.OnRecvQuit, AddressOf simconnect_OnRecvQuit
+        AddHandler P3D_simconnect.OnRecvException, AddressOf simconnect_OnRecvException
+        AddHandler P3D_simconnect.OnRecvEvent, AddressOf simconnect_OnRecvEvent
+        AddHandler P3D_simconnect.OnRecvEventObjectAddremove, AddressOf simconnect_OnRecvEventObjectAddremove
+        AddHandler P3D_simconnect.OnRecvSimobjectData, AddressOf simconnect_OnRecvSimobjectData
+        AddHandler P3D_simconnect.OnRecvSimobjectDataBytype, AddressOf simconnect_OnRecvSimobjectDataByType
+
+        ' Each definition follows the field order and width of its structure in frmMain.5.vb.
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "AIRSPEED INDICATED", "knots", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE LATITUDE", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE LONGITUDE", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE ALTITUDE", "feet", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE ALT ABOVE GROUND", "feet", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE PITCH DEGREES", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE BANK DEGREES", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE HEADING DEGREES TRUE", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "PLANE HEADING DEGREES MAGNETIC", "degrees", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "VELOCITY WORLD X", "feet per second", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "VELOCITY WORLD Y", "feet per second", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "VELOCITY WORLD Z", "feet per second", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "SIM ON GROUND", "bool", SIMCONNECT_DATATYPE.INT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructPos, "TIME OF DAY", "enum", SIMCONNECT_DATATYPE.INT32, 0, 0)
+        P3D_simconnect.RegisterDataDefineStruct(Of StructPos)(DEFTITLE.StructPos)
+
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructACTitle, "CATEGORY", Nothing, SIMCONNECT_DATATYPE.STRING256, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.StructACTitle, "TITLE", Nothing, SIMCONNECT_DATATYPE.STRING256, 0, 0)
+        P3D_simconnect.RegisterDataDefineStruct(Of StructACTitle)(DEFTITLE.StructACTitle)
+
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.XYZPBH, "PLANE HEADING DEGREES TRUE", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.XYZPBH, "PLANE BANK DEGREES", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.XYZPBH, "PLANE PITCH DEGREES", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.XYZPBH, "PLANE LATITUDE", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.XYZPBH, "PLANE LONGITUDE", "radians", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.AddToDataDefinition(DEFTITLE.XYZPBH, "PLANE ALTITUDE", "feet", SIMCONNECT_DATATYPE.FLOAT32, 0, 0)
+        P3D_simconnect.RegisterDataDefineStruct(Of XYZPBH)(DEFTITLE.XYZPBH)
+
+        ' ACPos follows the user aircraft every second.
+        P3D_simconnect.RequestDataOnSimObject(DATA_REQUEST_ID.REQUEST_ID_0, DEFTITLE.StructPos, SimConnect.SIMCONNECT_OBJECT_ID_USER, SIMCONNECT_PERIOD.SECOND, SIMCONNECT_DATA_REQUEST_FLAG.DEFAULT, 0, 0, 0)
+
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_Pause, "PAUSE_TOGGLE")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, "SLEW_ON")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, "AXIS_SLEW_AHEAD_SET")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_SET_SLEW_ALT, "AXIS_SLEW_ALT_SET")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_SET_SLEW_HDG, "AXIS_SLEW_HEADING_SET")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_SET_SLEW_BANK, "AXIS_SLEW_BANK_SET")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_SET_SLEW_PITCH, "AXIS_SLEW_PITCH_SET")
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_SET_SLEW_SIDE, "AXIS_SLEW_SIDEWAYS_SET")
+        ' A custom event, so another client or a key binding can ask for the birds to be parked.
+        P3D_simconnect.MapClientEventToSimEvent(EVENT_ID.EVENT_REQUEST_MOVEBIRDS, "XBirds.MoveBirds")
+        P3D_simconnect.AddClientEventToNotificationGroup(InputGroupID.NotifiedGroup, EVENT_ID.EVENT_Pause, True)
+        P3D_simconnect.AddClientEventToNotificationGroup(InputGroupID.NotifiedGroup, EVENT_ID.EVENT_REQUEST_MOVEBIRDS, False)
+
+        P3D_simconnect.SubscribeToSystemEvent(EVENT_ID.EVENT_SimStart, "SimStart")
+        P3D_simconnect.SubscribeToSystemEvent(EVENT_ID.EVENT_SimStop, "SimStop")
+        P3D_simconnect.SubscribeToSystemEvent(EVENT_ID.EVENT_Pause, "Pause")
+        P3D_simconnect.SubscribeToSystemEvent(EVENT_ID.EVENT_Crashed, "Crashed")
+        P3D_simconnect.SubscribeToSystemEvent(EVENT_ID.SYSTEM_OBJECT_ADDED, "ObjectAdded")
+
+        P3D_simconnect.MenuAddItem("XBirds", EVENT_ID.Menu_MAINMENU, 0)
+        P3D_simconnect.MenuAddSubItem(EVENT_ID.Menu_MAINMENU, "Start XBirds Autogen", EVENT_ID.Menu_SubSTARTSTOP, 0)
+        P3D_simconnect.MenuAddSubItem(EVENT_ID.Menu_MAINMENU, "Show XBirds", EVENT_ID.Menu_SubSHOW, 0)
+    End Sub
+
     Public Sub Clean_Menu()
         P3D_simconnect.MenuDeleteSubItem(EVENT_ID.Menu_MAINMENU, EVENT_ID.Menu_SubSHOW)
         P3D_simconnect.MenuDeleteSubItem(EVENT_ID.Menu_MAINMENU, EVENT_ID.Menu_SubSTARTSTOP)
@@ -306,7 +378,7 @@ Partial Public Class frmMain
 
         Select Case CType(data.dwRequestID, DATA_REQUEST_ID)
 
-            Case DATA_REQUEST_ID.REQUEST_ID_GetDevID
+            Case DATA_REQUEST_ID.REQUEST_ID_GetIDSmall
                 ACtraffic = CType(data.dwData(0), StructACTitle)
 
                 If ACtraffic.title = cboCreate.Text Then
@@ -398,7 +470,7 @@ Partial Public Class frmMain
                     tmrScanIDs.Enabled = True
                 End If
 
-            Case DATA_REQUEST_ID.CheckNonAIDB
+            Case DATA_REQUEST_ID.REQUEST_ID_GetIDCustom
                 ACWithin = CType(data.dwData(0), StructACTitle)
                 If ACWithin.title.StartsWith("aix") Then
                     ' customcount is not reset here, so it keeps adding across replies.
@@ -683,11 +755,11 @@ Partial Public Class frmMain
         Else
             ' Any other generaltime value leaves TimeFactor unchanged.
             Select Case ACPos.generaltime
-                Case General_Time.Day
+                Case TimeOfDay.Day
                     TimeFactor = 1
-                Case General_Time.Sunset
+                Case TimeOfDay.DawnDusk
                     TimeFactor = 0.3
-                Case General_Time.Night
+                Case TimeOfDay.Night
                     TimeFactor = 0
             End Select
 

@@ -91,11 +91,12 @@ Partial Public Class frmMain
         Menu_SubSTARTSTOP
         Menu_SubSHOW
         Menu_SubCLEARRADIUS
-        SYSTEM_SIMSTART
-        SYSTEM_SIMSTOP
+        EVENT_SimStart
+        EVENT_SimStop
         SYSTEM_PAUSE
-        SYSTEM_CRASHRESET
+        EVENT_Crashed
         SYSTEM_OBJECT_ADDED
+        EVENT_REQUEST_MOVEBIRDS
 
     End Enum
 
@@ -198,6 +199,8 @@ Partial Public Class frmMain
         If cmdCreate.Text <> Nothing Then
             ' Set before PositionBirds so that it sees single-object mode.
             InjectSingle = True
+            ' tmrExitSingle ends single mode after its interval.
+            tmrExitSingle.Enabled = True
 
             PositionBirds()
 
