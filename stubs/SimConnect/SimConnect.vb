@@ -110,6 +110,12 @@ Public Class SimConnect
         Public Name As String
         Public Scale As Double
         Public Type As SIMCONNECT_DATATYPE
+
+        Public ReadOnly Property Width As Integer
+            Get
+                Return If(Type = SIMCONNECT_DATATYPE.STRING256, 256, 4)
+            End Get
+        End Property
     End Class
 
     Private Class MenuEntry
@@ -291,7 +297,7 @@ Public Class SimConnect
                     Case Else
                         Objects(id)(d.Name) = BitConverter.ToSingle(bytes, at) / d.Scale
                 End Select
-                at += If(d.Type = SIMCONNECT_DATATYPE.STRING256, 256, 4)
+                at += d.Width
             Next
         End SyncLock
     End Sub
@@ -313,7 +319,7 @@ Public Class SimConnect
                 Case Else
                     BitConverter.GetBytes(CSng(CDbl(v) * d.Scale)).CopyTo(bytes, at)
             End Select
-            at += If(d.Type = SIMCONNECT_DATATYPE.STRING256, 256, 4)
+            at += d.Width
         Next
         Dim ptr = Marshal.AllocHGlobal(bytes.Length)
         Try
@@ -327,7 +333,7 @@ Public Class SimConnect
 
     Private Function Width(DefineID As [Enum]) As Integer
         Return Math.Max(Marshal.SizeOf(Structs(Key(DefineID))),
-                        Definitions(Key(DefineID)).Sum(Function(d) If(d.Type = SIMCONNECT_DATATYPE.STRING256, 256, 4)))
+                        Definitions(Key(DefineID)).Sum(Function(d) d.Width))
     End Function
 
     '---- AI objects ----
