@@ -33,7 +33,7 @@ Partial Public Class frmMain
             End If
 
             If System.IO.Directory.Exists(selectedPath & "\simobjects") Then
-                SimPath = selectedPath
+                Me.SimPath = selectedPath
 
                 SavePref()
 
@@ -169,6 +169,8 @@ Partial Public Class frmMain
             ConnectSimconnect.BackColor = Color.Tomato
             lblClick.BackColor = Color.Tomato
             tmrScanLarge.Enabled = False
+            tmrInject.Enabled = False
+            BirdsOn = False
             lblLookStart.Text = 0
             lblLookCount.Text = 0
 

@@ -137,6 +137,7 @@ Public Class SimConnect
     Private ReadOnly Notified As New HashSet(Of UInteger)
     Private ReadOnly Subscribed As New Dictionary(Of String, UInteger)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly Menu As New List(Of MenuEntry)
+    Private ReadOnly Created As New List(Of UInteger)
 
     Shared Sub New()
         Objects(1) = NewVars()
@@ -160,6 +161,10 @@ Public Class SimConnect
         SyncLock World
             Log("Dispose")
             Clients.Remove(Me)
+            ' The simulator removes the AI objects that a closing client created.
+            For Each id In Created
+                Objects.Remove(id)
+            Next
         End SyncLock
     End Sub
 
@@ -348,6 +353,7 @@ Public Class SimConnect
             vars("PLANE LONGITUDE") = InitPos.Longitude
             vars("PLANE ALTITUDE") = InitPos.Altitude
             Objects(id) = vars
+            Created.Add(id)
             SystemEvent("ObjectAdded", id)
         End SyncLock
     End Sub

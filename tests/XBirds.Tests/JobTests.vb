@@ -89,6 +89,24 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Disconnecting_during_the_autogen_removes_its_birds_and_a_new_start_creates_them()
+        Dim f = StartAutogen(15)
+        Dim ids = Birds(f).Select(Function(b) b(0)).ToList()
+        Click(f.ConnectSimconnect)
+        Wait(1)
+
+        Assert.False(f.tmrInject.Enabled)
+        Assert.DoesNotContain(Objects(), Function(o) ids.Contains(o(0)))
+
+        Click(f.lblClick)
+        Pump(Function() f.ConnectSimconnect.Text = "Simconnect Connected")
+        Feed("menu Start XBirds Autogen")
+        Pump(Function() f.tmrInject.Enabled AndAlso Not f.SimPaused)
+        Assert.Equal("230", f.lblLookCount.Text)
+        Assert.Equal(230, Birds(f).Count)
+    End Sub
+
+    <Fact>
     Public Sub Start_autogen_creates_collects_and_parks_every_bird()
         Dim f As XBirds.frmMain = Nothing
         Dim printed = Helpers.Printed(Sub() f = StartAutogen(10))
