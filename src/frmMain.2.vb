@@ -18,18 +18,18 @@ Partial Public Class frmMain
         ' A DelayFactor of 100 makes DelayFor sleep exactly the requested milliseconds.
         DelayFactor = 100
 
+        ' The default, set before LoadPref so that a loaded HS_CountBias value sets its own Bias.
+        Bias = 1 'set defaults for birds
         LoadPref()
         ScanSimObjects()
-        ' This runs after LoadPref, so Bias is 1 here whatever a loaded HS_CountBias value set it
-        ' to.
-        Bias = 1 'set defaults for birds
         LookUpLow = -1
         ToggleSimconnect()
     End Sub
 
     Private Sub frmMain_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
-        ' The connection goes through the same toggle as load and the two click handlers.
-        ToggleSimconnect()
+        ' The connection goes through the same toggle as load and the two click handlers, here
+        ' only to close it.
+        If Not P3D_simconnect Is Nothing Then ToggleSimconnect()
     End Sub
 
 

@@ -231,7 +231,7 @@ Partial Public Class frmMain
 
                 ' Eight IDs: one leader, four on the 160 degree line and three on the 200 degree
                 ' line.
-                cc = GetIDList(isFlockBird, rWMax, 8)
+                cc = GetIDList(True, rWMax, 8)
 
                 'Place bird in the is flocking position
                 cc1 = cc
@@ -282,8 +282,8 @@ Partial Public Class frmMain
 
             End If
 
-            ' Frequency is in seconds. A value of 10 gives a next interval between 0 and 10000 ms.
-            tmrInject.Interval = Rnd() * HS_Frequency.Value * 1000
+            ' Frequency is in seconds. A value of 10 gives a next interval between 1 and 10000 ms.
+            tmrInject.Interval = Math.Max(1, CInt(Rnd() * HS_Frequency.Value * 1000))
         End If
     End Sub
 
@@ -405,6 +405,11 @@ Partial Public Class frmMain
 
         'use next statement if a reduced field of view is required
         ACHeadingPlus = BirdHeading - ACPos.AC_Heading
+        If ACHeadingPlus > Math.PI Then
+            ACHeadingPlus -= Math.PI * 2
+        ElseIf ACHeadingPlus < -Math.PI Then
+            ACHeadingPlus += Math.PI * 2
+        End If
 
         If ACHeadingPlus < Math.PI / 2 And ACHeadingPlus > (-Math.PI / 2) Then
             Return True
@@ -505,7 +510,7 @@ Partial Public Class frmMain
             uRate = rate
         Else
             ' Negative rates are mapped into the unsigned range the event data takes.
-            uRate = 4294967295 + rate
+            uRate = 4294967296 + rate
         End If
 
 
@@ -518,7 +523,7 @@ Partial Public Class frmMain
         If rate >= 0 Then
             uRate = rate
         Else
-            uRate = 4294967295 + rate
+            uRate = 4294967296 + rate
         End If
 
         P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_SIDE, uRate, hSimconnect.Group1, 0)
@@ -530,7 +535,7 @@ Partial Public Class frmMain
         If rate >= 0 Then
             uRate = rate
         Else
-            uRate = 4294967295 + rate
+            uRate = 4294967296 + rate
         End If
 
         P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_ALT, uRate, hSimconnect.Group1, 0)
@@ -628,6 +633,7 @@ Partial Public Class frmMain
                 sr.Close()
                 sr = Nothing
             Catch
+                If Not sr Is Nothing Then sr.Close()
                 DelayFactor = 100
             End Try
         Else
@@ -730,7 +736,7 @@ Partial Public Class frmMain
                                             BirdCount_NF += 1
                                             BirdTypeNF(BirdCount_NF).Title = payload
                                             BirdTypeNF(BirdCount_NF).FlockBird = False
-                                        ElseIf BirdCount_F < 10 Then
+                                        ElseIf payload.Substring(5, 1) <> "0" And BirdCount_F < 10 Then
                                             BirdCount_F += 1
                                             BirdTypeF(BirdCount_F).Title = payload
                                             BirdTypeF(BirdCount_F).FlockBird = True

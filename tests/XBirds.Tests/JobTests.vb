@@ -10,10 +10,11 @@ Public Class JobTests
     <Fact>
     Public Sub Start_reads_the_settings_and_counts_the_titles()
         Dim simPath = SimFolder(BirdsCfg())
-        Dim f = Start("Path=" & simPath & "\" & vbCrLf & "Frequency=20" & vbCrLf & "BirdsAtNightOn=1")
+        Dim f = Start("Path=" & simPath & "\" & vbCrLf & "Frequency=20" & vbCrLf & "Bias=3" & vbCrLf & "BirdsAtNightOn=1")
 
         Assert.Equal(simPath, f.txtSimPath.Text)
         Assert.Equal(20, f.HS_Frequency.Value)
+        Assert.Equal(4.0F, f.Bias)
         Assert.True(f.chkBirdsNight.Checked)
         Assert.Equal("2 x 100 = 200", f.lblFCount.Text)
         Assert.Equal("1 x 30 = 30", f.lblNFCount.Text)

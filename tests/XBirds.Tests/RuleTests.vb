@@ -75,7 +75,7 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub PositionBirds_places_none_at_time_factor_0_and_one_single_above_AltEnd()
+    Public Sub PositionBirds_places_none_at_time_factor_0_one_single_above_AltEnd_a_flock_formation_and_no_0_ms_interval()
         Dim f = StartAutogen(25)
         f.tmrInject.Enabled = False
         f.tmrScanLarge.Enabled = False
@@ -88,6 +88,20 @@ Public Class RuleTests
         Dim printed = Helpers.Printed(AddressOf f.PositionBirds)
         Assert.Equal(1, Regex.Matches(printed, "SetDataOnSimObject XYZPBH").Count)
         Assert.Equal("1 / 1", f.lblGetBirds.Text)
+
+        ' A group of one non-flock bird, then always the formation: eight birds of a flock type.
+        f.ACPos.AC_alt = 2500
+        f.HS_Count.Value = 0
+        f.HS_CountBias.Value = -3
+        f.PositionBirds()
+        Assert.Equal(8, Placed(f).Where(Function(b) b(1) <> Titles(2)).Count)
+
+        ' Seeded so that the draw for the next interval, the 17th on this path, rounds to 0 ms at 3 s.
+        f.HS_Frequency.Value = 3
+        Rnd(-1)
+        Randomize(404)
+        f.PositionBirds()
+        Assert.InRange(f.tmrInject.Interval, 1, 3000)
     End Sub
 
     <Fact>
@@ -115,12 +129,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub FrontHemisphere_is_the_half_ahead_of_the_heading()
+    Public Sub FrontHemisphere_is_the_half_ahead_of_the_heading_also_across_north()
         Using f As New frmMain
             f.ACPos.AC_Heading = 0
             Assert.True(f.FrontHemisphere(0.1, 1))
             Assert.False(f.FrontHemisphere(0.1, -1))
             Assert.False(f.FrontHemisphere(1, 0))
+            f.ACPos.AC_Heading = 6.2
+            Assert.True(f.FrontHemisphere(0.1, 1))
+            f.ACPos.AC_Heading = 0.1
+            Assert.True(f.FrontHemisphere(-0.1, 1))
         End Using
     End Sub
 
