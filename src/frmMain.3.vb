@@ -540,7 +540,7 @@ Partial Public Class frmMain
 
         Try
             If Not P3D_simconnect Is Nothing Then
-                P3D_simconnect.SetInputGroupState(InputGroupID.NotifiedGroup, 0)
+                P3D_simconnect.SetInputGroupState(InputGroupID.NotifiedGroup, SIMCONNECT_STATE.SIMCONNECT_STATE_OFF)
                 P3D_simconnect.SetNotificationGroupPriority(InputGroupID.NotifiedGroup, SimConnect.SIMCONNECT_GROUP_PRIORITY_LOWEST)
 
                 ConnectSimconnect.Text = "Simconnect Error" & vbNewLine & "Simconnect Disconnected" & "Click to Re-connect"
@@ -649,7 +649,7 @@ Partial Public Class frmMain
         [long] = ACPos.AC_long * 180 / Math.PI
 
         '---- CREATE RING -----
-        dHeading = ACPos.AC_Heading + 2.356194490192345 '3pi/4, pointing F=0
+        dHeading = ACPos.AC_Heading + 3 * Math.PI / 4 'pointing F=0
         RingWidth = Math.Sin(dHeading) * 3000  'approx 1/2 Mile ahead
         RingHeight = Math.Cos(dHeading) * 3000
 

@@ -159,14 +159,14 @@ Partial Public Class frmMain
                 lblDevLong.Text = devLong
 
                 If IDList(idx) > 0 Then
-                    P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(idx), 0, NewPos)
+                    P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(idx), SIMCONNECT_DATA_SET_FLAG.DEFAULT, NewPos)
                 End If
             Next
 
             ' The slew event is sent only after every bird in the group has been positioned.
             For idx = 1 To slewCount
                 If IDList(idx) > 0 Then
-                    P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, hSimconnect.Group1, 0)
+                    P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
                 End If
             Next
 
@@ -238,7 +238,7 @@ Partial Public Class frmMain
                 ' IDs are taken from the end of the list downward. cc1 keeps the full count so the
                 ' slew loop below covers every bird placed.
                 If IDList(cc) > 0 Then
-                    P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(cc), 0, NewPos)
+                    P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(cc), SIMCONNECT_DATA_SET_FLAG.DEFAULT, NewPos)
                     cc -= 1
                 End If
 
@@ -250,7 +250,7 @@ Partial Public Class frmMain
                     NewPos.AC_alt = alt - 2 * idx
 
                     If IDList(cc) > 0 Then
-                        P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(cc), 0, NewPos)
+                        P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(cc), SIMCONNECT_DATA_SET_FLAG.DEFAULT, NewPos)
                         cc -= 1
                         If cc = 0 Then
                             Exit For
@@ -265,7 +265,7 @@ Partial Public Class frmMain
                     NewPos.AC_alt = alt + 2 * idx
 
                     If IDList(cc) > 0 Then
-                        P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(cc), 0, NewPos)
+                        P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, IDList(cc), SIMCONNECT_DATA_SET_FLAG.DEFAULT, NewPos)
                         cc -= 1
                         If cc = 0 Then
                             Exit For
@@ -276,7 +276,7 @@ Partial Public Class frmMain
 
                 For idx = 1 To cc1
                     If IDList(idx) > 0 Then
-                        P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, hSimconnect.Group1, 0)
+                        P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
                     End If
                 Next
 
@@ -514,7 +514,7 @@ Partial Public Class frmMain
         End If
 
 
-        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, uRate, hSimconnect.Group1, 0)
+        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, uRate, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
     End Sub
 
     Public Sub SlewSideways(ByVal objectID As Integer, ByVal rate As Integer)
@@ -526,7 +526,7 @@ Partial Public Class frmMain
             uRate = 4294967296 + rate
         End If
 
-        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_SIDE, uRate, hSimconnect.Group1, 0)
+        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_SIDE, uRate, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
     End Sub
 
     Public Sub SlewAlt(ByVal objectID As Integer, ByVal rate As Integer)
@@ -538,7 +538,7 @@ Partial Public Class frmMain
             uRate = 4294967296 + rate
         End If
 
-        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_ALT, uRate, hSimconnect.Group1, 0)
+        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_ALT, uRate, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
     End Sub
 
 
@@ -752,7 +752,7 @@ Partial Public Class frmMain
         Next
         If Not BirdFound Then
             lblPathError.Visible = True
-            MsgBox("Please Enter the path or Browse to your" & Chr(13) & Chr(10) & "FSX.exe / Prepar3D.exe folder" & Chr(13) & Chr(10) & "then 'Save Settings'", MsgBoxStyle.Critical)
+            MsgBox("Please Enter the path or Browse to your" & vbCrLf & "FSX.exe / Prepar3D.exe folder" & vbCrLf & "then 'Save Settings'", MsgBoxStyle.Critical)
         Else
             lblPathError.Visible = False
         End If
