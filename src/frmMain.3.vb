@@ -326,8 +326,7 @@ Partial Public Class frmMain
             Case DATA_REQUEST_ID.REQUEST_ID_0
                 ' Injection resumes once AGL reaches the start value. On the ground with a nonzero
                 ' start value, injection stops and the trigger is re-armed.
-                Dim pos = CType(data.dwData(0), StructPos)
-                ACPos = pos
+                ACPos = CType(data.dwData(0), StructPos)
                 If AGLTrigger And ACPos.AC_AGL >= HS_AltStart.Value And BirdsOn Then
                     tmrInject.Enabled = True
                     AGLTrigger = False
@@ -535,8 +534,7 @@ Partial Public Class frmMain
         End Select
 
 
-        Dim str1 = "Simconnect Error " & data.dwException
-        MsgBox(str1)
+        MsgBox("Simconnect Error " & data.dwException)
 
         Try
             If Not P3D_simconnect Is Nothing Then

@@ -421,7 +421,7 @@ Partial Public Class frmMain
 
     Public Function RndHeading() As Single
 
-        Dim hDA, hd, WF As Single
+        Dim hDA, WF As Single
 
         'Range is now 0.5 to 1.0
         WF = -0.0083 * ACPos.AC_ASI + 1.33
@@ -443,11 +443,8 @@ Partial Public Class frmMain
 
         If hDA >= 360 Then hDA -= 360
 
-        hd = hDA
-
-
         txtHeading.Text = hDA
-        Return hd
+        Return hDA
 
     End Function
 
@@ -756,12 +753,12 @@ Partial Public Class frmMain
         Else
             lblPathError.Visible = False
         End If
-        lblNFCount.Text = BirdCount_NF & " x 30 = " & CStr(BirdCount_NF * 30)
-        lblFCount.Text = BirdCount_F & " x 100 = " & CStr((BirdCount_F) * 100)
+        lblNFCount.Text = BirdCount_NF & " x 30 = " & BirdCount_NF * 30
+        lblFCount.Text = BirdCount_F & " x 100 = " & BirdCount_F * 100
 
         ' 30 birds per non-flocking type and 100 per flocking type, the same slot counts GetIDList
         ' and ClearScan use before CountMultiplier.
-        TargetCount = CInt(BirdCount_NF * 30) + CInt(BirdCount_F * 100)
+        TargetCount = BirdCount_NF * 30 + BirdCount_F * 100
 
         lblTotalCount.Text = "Total to Create = " & TargetCount
 

@@ -325,12 +325,12 @@ Partial Public Class frmMain
         ' Places a point 120 ft ahead along the aircraft heading: sin gives the east share and cos
         ' the north share, so at heading 90° all 120 ft go east. The absolute latitude makes both
         ' hemispheres use the same scale.
-        Dim Long120 = FeetEW_to_Long(120 * Math.Sin(ACPos.AC_Heading), Math.Abs(ACPos.AC_lat * 180 / pi))
-        Dim Lat120 = -FeetNS_to_Lat(120 * Math.Cos(ACPos.AC_Heading), Math.Abs(ACPos.AC_lat * 180 / pi))
+        Dim Long120 = FeetEW_to_Long(120 * Math.Sin(ACPos.AC_Heading), Math.Abs(ACPos.AC_lat * 180 / PI))
+        Dim Lat120 = -FeetNS_to_Lat(120 * Math.Cos(ACPos.AC_Heading), Math.Abs(ACPos.AC_lat * 180 / PI))
 
         ' Subtracting the negated Lat120 moves the point north when the heading is north.
-        devLat = ACPos.AC_lat * 180 / pi - Lat120
-        devLong = ACPos.AC_long * 180 / pi + Long120
+        devLat = ACPos.AC_lat * 180 / PI - Lat120
+        devLong = ACPos.AC_long * 180 / PI + Long120
 
         lblDevLat.Text = CStr(devLat)
         lblDevLong.Text = CStr(devLong)
