@@ -12,11 +12,11 @@ Partial Public Class frmMain
         Dim dist As Single
         Dim NextPosE, NextPosN As Single
         Dim nX, nY, VVelocity As Single
-        Dim deltaHeading As Single
+        Dim deltaBank As Single
         Dim slewCount, idx As Integer
         Dim slewDelay As Integer
-        Dim hidx, hidy, vidx As Single
-        Dim rWMax, hDelta, vDelta, hRndHd, hdY, CFrequency As Single
+        Dim latOffset, longOffset, altOffset As Single
+        Dim BirdType, hDelta, vDelta, latScatter, longScatter, CFrequency As Single
         Dim BirdName As String
 
         Dim NewPos As XYZPBH
@@ -111,19 +111,19 @@ Partial Public Class frmMain
 
             'Set up variables to start with population loop
             If slewCount < 3 Then
-                rWMax = Int((Rnd() * BirdCount_NF)) + 1
-                BirdName = (BirdTypeNF(rWMax).Title)
+                BirdType = Int((Rnd() * BirdCount_NF)) + 1
+                BirdName = (BirdTypeNF(BirdType).Title)
                 isFlockBird = False
             Else
-                rWMax = Int(Rnd() * BirdCount_F) + 1
-                BirdName = BirdTypeF(rWMax).Title
+                BirdType = Int(Rnd() * BirdCount_F) + 1
+                BirdName = BirdTypeF(BirdType).Title
                 isFlockBird = True
             End If
 
             'Calculate random in flight (Scattering) variables
             hDelta = HS_HScatter.Value / 0.3048
-            hRndHd = FeetNS_to_Lat(hDelta, ACPos.AC_lat)
-            hdY = FeetEW_to_Long(hDelta, ACPos.AC_lat)
+            latScatter = FeetNS_to_Lat(hDelta, ACPos.AC_lat)
+            longScatter = FeetEW_to_Long(hDelta, ACPos.AC_lat)
             vDelta = HS_VScatter.Value
 
             'Loop through all the set of identifed special fx birds for a particular group (species) and initialize
@@ -132,29 +132,29 @@ Partial Public Class frmMain
             If slewCount > 0 Then
                 ' GetIDList may find fewer free birds than requested. The count is replaced so the
                 ' loops below only read filled IDList slots.
-                slewCount = GetIDList(isFlockBird, rWMax, slewCount)
+                slewCount = GetIDList(isFlockBird, BirdType, slewCount)
             End If
 
 
             For idx = 1 To slewCount
-                ' hRndHd and hdY are full scatter spans in degrees, so each offset is uniform
-                ' within half of that span on either side.
-                hidx = Rnd() * hRndHd - hRndHd / 2 'The inject position is selected
-                hidy = Rnd() * hdY - hdY / 2
-                vidx = Rnd() * vDelta - vDelta / 2
+                ' latScatter and longScatter are full scatter spans in degrees, so each offset is
+                ' uniform within half of that span on either side.
+                latOffset = Rnd() * latScatter - latScatter / 2 'The inject position is selected
+                longOffset = Rnd() * longScatter - longScatter / 2
+                altOffset = Rnd() * vDelta - vDelta / 2
                 ' A random value between -50 and 50 is written to bank, while every bird in the
                 ' group shares one heading.
-                deltaHeading = Rnd() * 100 - 50
+                deltaBank = Rnd() * 100 - 50
                 NewPos.AC_heading = heading
                 NewPos.AC_pitch = 0
-                NewPos.AC_bank = deltaHeading
+                NewPos.AC_bank = deltaBank
                 ' NewPos takes radians, while PosData above takes degrees.
-                NewPos.AC_lat = (TargetLat + hidx) * Math.PI / 180
-                NewPos.AC_long = (TargetLong + hidy) * Math.PI / 180
-                NewPos.AC_alt = alt + vidx
+                NewPos.AC_lat = (TargetLat + latOffset) * Math.PI / 180
+                NewPos.AC_long = (TargetLong + longOffset) * Math.PI / 180
+                NewPos.AC_alt = alt + altOffset
 
-                devLong = TargetLong + hidy
-                devLat = TargetLat + hidx
+                devLong = TargetLong + longOffset
+                devLat = TargetLat + latOffset
                 lblDevLat.Text = devLat
                 lblDevLong.Text = devLong
 
@@ -185,17 +185,17 @@ Partial Public Class frmMain
             'If there are 100 out 1-in-100 time
             If Rnd() < (TF * TimeFactor * CFrequency) Then
                 'Select a random bird type from the flocking list
-                rWMax = Int(Rnd() * BirdCount_F) + 1
-                BirdName = BirdTypeF(rWMax).Title
+                BirdType = Int(Rnd() * BirdCount_F) + 1
+                BirdName = BirdTypeF(BirdType).Title
 
                 'The inject position is selected
-                hidx = Rnd() * hRndHd - hRndHd / 2
-                hidy = Rnd() * hdY - hdY / 2
-                vidx = Rnd() * vDelta - vDelta / 2
+                latOffset = Rnd() * latScatter - latScatter / 2
+                longOffset = Rnd() * longScatter - longScatter / 2
+                altOffset = Rnd() * vDelta - vDelta / 2
 
-                TargetLat = TargetLat + hidx
-                TargetLong = TargetLong + hidy
-                alt = alt + vidx
+                TargetLat = TargetLat + latOffset
+                TargetLong = TargetLong + longOffset
+                alt = alt + altOffset
 
                 NewPos.AC_lat = TargetLat * Math.PI / 180
                 NewPos.AC_long = TargetLong * Math.PI / 180
@@ -231,7 +231,7 @@ Partial Public Class frmMain
 
                 ' Eight IDs: one leader, four on the 160 degree line and three on the 200 degree
                 ' line.
-                cc = GetIDList(True, rWMax, 8)
+                cc = GetIDList(True, BirdType, 8)
 
                 'Place bird in the is flocking position
                 cc1 = cc
