@@ -492,9 +492,9 @@ Partial Public Class frmMain
         ' During a single injection, each added object is released, slewed and moved 400 ahead.
         If InjectSingle Then
             P3D_simconnect.AIReleaseControl(AIID, EVENT_ID.EVENT_REQUEST_AI_RELEASE)
-            P3D_simconnect.TransmitClientEvent(AIID, EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, 1, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
+            P3D_simconnect.TransmitClientEvent(AIID, EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, 1, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
 
-            P3D_simconnect.TransmitClientEvent(AIID, EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, 400, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
+            P3D_simconnect.TransmitClientEvent(AIID, EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, 400, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
 
         End If
 
@@ -512,7 +512,7 @@ Partial Public Class frmMain
             P3D_simconnect.RemoveClientEvent(InputGroupID.NotifiedGroup, Event_ID_Enum)
         End If
 
-        P3D_simconnect.TransmitClientEvent(0, Event_ID_Enum, 0, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
+        P3D_simconnect.TransmitClientEvent(0, Event_ID_Enum, 0, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
 
         If NoNotification Then
             P3D_simconnect.AddClientEventToNotificationGroup(InputGroupID.NotifiedGroup, Event_ID_Enum, True)
@@ -702,7 +702,7 @@ Partial Public Class frmMain
         For b = 0 To LookUpCount - 1
             If LookUp(b).BirdTypeNum > 0 Then
                 P3D_simconnect.AIReleaseControl(b + LookUpLow, EVENT_ID.EVENT_REQUEST_AI_RELEASE)
-                P3D_simconnect.TransmitClientEvent(b + LookUpLow, EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, 1, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
+                P3D_simconnect.TransmitClientEvent(b + LookUpLow, EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, 1, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
                 P3D_simconnect.SetDataOnSimObject(DEFTITLE.XYZPBH, b + LookUpLow, SIMCONNECT_DATA_SET_FLAG.DEFAULT, pos)
             End If
         Next

@@ -166,7 +166,7 @@ Partial Public Class frmMain
             ' The slew event is sent only after every bird in the group has been positioned.
             For idx = 1 To slewCount
                 If IDList(idx) > 0 Then
-                    P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
+                    P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
                 End If
             Next
 
@@ -276,7 +276,7 @@ Partial Public Class frmMain
 
                 For idx = 1 To cc1
                     If IDList(idx) > 0 Then
-                        P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
+                        P3D_simconnect.TransmitClientEvent(IDList(idx), EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, Bird_Slew, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
                     End If
                 Next
 
@@ -511,7 +511,7 @@ Partial Public Class frmMain
         End If
 
 
-        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, uRate, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
+        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_AHEAD, uRate, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
     End Sub
 
     Public Sub SlewSideways(ByVal objectID As Integer, ByVal rate As Integer)
@@ -523,7 +523,7 @@ Partial Public Class frmMain
             uRate = 4294967296 + rate
         End If
 
-        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_SIDE, uRate, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
+        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_SIDE, uRate, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
     End Sub
 
     Public Sub SlewAlt(ByVal objectID As Integer, ByVal rate As Integer)
@@ -535,7 +535,7 @@ Partial Public Class frmMain
             uRate = 4294967296 + rate
         End If
 
-        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_ALT, uRate, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
+        P3D_simconnect.TransmitClientEvent(objectID, EVENT_ID.EVENT_REQUEST_SET_SLEW_ALT, uRate, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.DEFAULT)
     End Sub
 
 

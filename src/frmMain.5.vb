@@ -116,7 +116,7 @@ Partial Public Class frmMain
         REQUEST_ID_GetIDPosition
     End Enum
 
-    Public Enum hSimconnect
+    Public Enum EventGroupID
         Group1
     End Enum
 
@@ -314,7 +314,7 @@ Partial Public Class frmMain
         ' The AI is released first, then slew is turned on with the value 1.
         P3D_simconnect.AIReleaseControl(CUInt(txtDevID.Text), EVENT_ID.EVENT_REQUEST_AI_RELEASE)
         ' With GROUPID_IS_PRIORITY, Group1 (0) is read as a priority value, not as a group.
-        P3D_simconnect.TransmitClientEvent(CUInt(txtDevID.Text), EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, 1, hSimconnect.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
+        P3D_simconnect.TransmitClientEvent(CUInt(txtDevID.Text), EVENT_ID.EVENT_REQUEST_AI_SET_SLEW, 1, EventGroupID.Group1, SIMCONNECT_EVENT_FLAG.GROUPID_IS_PRIORITY)
 
 
     End Sub
