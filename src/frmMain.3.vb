@@ -10,13 +10,13 @@ Partial Public Class frmMain
 
     Private Sub picBrowser_Click(sender As System.Object, e As System.EventArgs) Handles picBrowser.Click
 
-        Dim simpath As String
+        Dim startPath As String
         Dim selectedPath As String = Nothing
 
-        simpath = "C:\Program Files (x86)\Microsoft Games\Microsoft Flight Simulator X"
+        startPath = "C:\Program Files (x86)\Microsoft Games\Microsoft Flight Simulator X"
 
-        If Directory.Exists(simpath) Then
-            FolderBrowserDialog1.SelectedPath = simpath
+        If Directory.Exists(startPath) Then
+            FolderBrowserDialog1.SelectedPath = startPath
         End If
 
         If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then
